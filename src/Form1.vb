@@ -316,28 +316,28 @@ Public Class Form1
 				CLB1.Items.Add(IPlan(2), True)
 			Else
 			'Dianaversion ermitteln
-				If InStr(ListView1.Items(3).SubItems(1).ToString, "Access 2021  (64bit)", CompareMethod.Text) Then
+				If InStr(ListView1.Items(3).SubItems(1).Text, "Access 2021  (64bit)", CompareMethod.Text) Then
 					IPlan(2) = "Diana 2021 (64bit) installieren"
 					CLB1.Items.Add(IPlan(2), True)
-				ElseIf InStr(ListView1.Items(3).SubItems(1).ToString, "Access 2021  (32bit)", CompareMethod.Text) Then
+				ElseIf InStr(ListView1.Items(3).SubItems(1).Text, "Access 2021  (32bit)", CompareMethod.Text) Then
 					IPlan(2) = "Diana 2021 (32bit) installieren"
 					CLB1.Items.Add(IPlan(2), True)
-				ElseIf InStr(ListView1.Items(3).SubItems(1).ToString, "Access 2016/2019  (64bit)", CompareMethod.Text) Then
+				ElseIf InStr(ListView1.Items(3).SubItems(1).Text, "Access 2016/2019  (64bit)", CompareMethod.Text) Then
 					IPlan(2) = "Diana 2016 (64bit) installieren"
 					CLB1.Items.Add(IPlan(2), True)
-				ElseIf InStr(ListView1.Items(3).SubItems(1).ToString, "Access 2016/2019  (32bit)", CompareMethod.Text) Then
+				ElseIf InStr(ListView1.Items(3).SubItems(1).Text, "Access 2016/2019  (32bit)", CompareMethod.Text) Then
 					IPlan(2) = "Diana 2016 (32bit) installieren"
 					CLB1.Items.Add(IPlan(2), True)
-				ElseIf InStr(ListView1.Items(3).SubItems(1).ToString, "Access 2013  (32bit)", CompareMethod.Text) Then
+				ElseIf InStr(ListView1.Items(3).SubItems(1).Text, "Access 2013  (32bit)", CompareMethod.Text) Then
 					IPlan(2) = "Diana 2010 (32bit) installieren"
 					CLB1.Items.Add(IPlan(2), True)
-				ElseIf InStr(ListView1.Items(3).SubItems(1).ToString, "Access 2010  (32bit)", CompareMethod.Text) Then
+				ElseIf InStr(ListView1.Items(3).SubItems(1).Text, "Access 2010  (32bit)", CompareMethod.Text) Then
 					IPlan(2) = "Diana 2010 (32bit) installieren"
 					CLB1.Items.Add(IPlan(2), True)
-				ElseIf InStr(ListView1.Items(3).SubItems(1).ToString, "Access 365  (64bit)", CompareMethod.Text) Then
+				ElseIf InStr(ListView1.Items(3).SubItems(1).Text, "Access 365  (64bit)", CompareMethod.Text) Then
 					IPlan(2) = "Diana 2016 (64bit) installieren"
 					CLB1.Items.Add(IPlan(2), True)
-				ElseIf InStr(ListView1.Items(3).SubItems(1).ToString, "Access 365  (32bit)", CompareMethod.Text) Then
+				ElseIf InStr(ListView1.Items(3).SubItems(1).Text, "Access 365  (32bit)", CompareMethod.Text) Then
 					IPlan(2) = "Diana 2016 (32bit) installieren"
 					CLB1.Items.Add(IPlan(2), True)
 				Else
