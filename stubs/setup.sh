@@ -1,14 +1,17 @@
 #!/usr/bin/env bash
 # Stand-in-Umgebung für die Server und Programme des Herstellers (als root): Debian-Pakete, Hosts,
-# Zertifikat, Konto kunde/geheim, Installer und Zip-Dateien aus Download.vb, nginx und Xvfb :99.
+# Zertifikat, Konto kunde/geheim, Arbeitsordner out/lauf mit Link C: auf /, Installer und
+# Zip-Dateien aus Download.vb, nginx und Xvfb :99.
 set -euo pipefail
 cd "$(dirname "$0")"
-command -v mono Xvfb nginx zip cert-sync >/dev/null || {
+pakete='mono-complete ca-certificates-mono xvfb nginx openssl zip'
+dpkg -s $pakete >/dev/null 2>&1 || {
   apt-get update -q
-  DEBIAN_FRONTEND=noninteractive apt-get install -y -q mono-complete ca-certificates-mono xvfb nginx openssl zip
+  DEBIAN_FRONTEND=noninteractive apt-get install -y -q $pakete
 }
 grep -q ' www.softwarehaus.example' /etc/hosts || echo '127.0.0.1 www.softwarehaus.example downloads.example' >>/etc/hosts
-mkdir -p out/www/kundenbereich/diana/32bit out/terra
+mkdir -p out/www/kundenbereich/diana/32bit out/terra out/lauf
+ln -sfn / out/lauf/C:
 if [ ! -f out/server.crt ]; then
   openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj /CN=www.softwarehaus.example \
     -addext 'subjectAltName=DNS:www.softwarehaus.example,DNS:downloads.example' \
