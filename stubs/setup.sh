@@ -13,7 +13,7 @@ grep -q ' www.softwarehaus.example' /etc/hosts || echo '127.0.0.1 www.softwareha
 mkdir -p out/www/kundenbereich/diana/32bit out/terra out/lauf
 ln -sfn / out/lauf/C:
 if [ ! -f out/server.crt ]; then
-  openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj /CN=www.softwarehaus.example \
+  openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=www.softwarehaus.example/O=Stand-in $(date +%s%N)" \
     -addext 'subjectAltName=DNS:www.softwarehaus.example,DNS:downloads.example' \
     -addext 'basicConstraints=critical,CA:TRUE' -keyout out/server.key -out out/server.crt 2>/dev/null
   cert-sync --user out/server.crt >/dev/null
