@@ -16,8 +16,8 @@ if [ ! -f out/server.crt ]; then
   openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=www.softwarehaus.example/O=Stand-in $(date +%s%N)" \
     -addext 'subjectAltName=DNS:www.softwarehaus.example,DNS:downloads.example' \
     -addext 'basicConstraints=critical,CA:TRUE' -keyout out/server.key -out out/server.crt 2>/dev/null
-  cert-sync --user out/server.crt >/dev/null
 fi
+cert-sync --user out/server.crt >/dev/null
 echo "kunde:$(openssl passwd -apr1 geheim)" >out/htpasswd
 ln -sfn ../../../aktversionen.txt out/www/kundenbereich/aktversionen.txt
 dotnet build Herstellerprogramm -o out/bin -v q -nologo >/dev/null
