@@ -3,7 +3,7 @@ Public Class FormularTests
     Implements IDisposable
 
     Const Access2016 = "C:\Program Files (x86)\Microsoft Office\Office16\"
-    Const Served = "out/www/kundenbereich/diana/32bit/"
+    Const Ausgeliefert = "out/www/kundenbereich/diana/32bit/"
 
     Public Sub New()
         Environment.CurrentDirectory = StubPfad("out/lauf")
@@ -61,7 +61,7 @@ Public Class FormularTests
         End Using
         Assert.Equal({"diana-x32.zip", "setup_zalvinia_diana.exe"}, Directory.GetFiles("/ZALVINIA/Install").Select(AddressOf Path.GetFileName).OrderBy(Function(N) N))
         For Each Datei In Directory.GetFiles("/ZALVINIA/Install")
-            Assert.Equal(File.ReadAllBytes(StubPfad(Served & Path.GetFileName(Datei))), File.ReadAllBytes(Datei))
+            Assert.Equal(File.ReadAllBytes(StubPfad(Ausgeliefert & Path.GetFileName(Datei))), File.ReadAllBytes(Datei))
         Next
     End Sub
 
