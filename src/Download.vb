@@ -76,7 +76,7 @@ Public Class Download
         Dim CntBytes As Integer = 0
         Dim FileLenght As Integer = 0
 
-
+        Button1.Enabled = False 'kein zweiter Start, solange der Download läuft
         If Directory.Exists("C:\ZALVINIA\Install") Then
             Dim Files() = Directory.GetFiles("C:\ZALVINIA\Install")
             For Each s In Files

@@ -53,7 +53,17 @@ Public Class FormularTests
     Public Sub NurDownloads_LaedtDieAngehaktenDateien()
         Zustand(Nothing, "63-MDE", True, Nothing)
         If Directory.Exists("/ZALVINIA/Install") Then Directory.Delete("/ZALVINIA/Install", True)
-        Using A As New Antworten(Sub(D) Anmelden(D, "kunde", "geheim"))
+        ' Ein zweiter Klick auf OK, während der Download läuft, darf ihn nicht stören.
+        Using A As New Antworten(Sub(D)
+                                     Dim L = DirectCast(D, Download)
+                                     Dim Nochmal As EventHandler = Nothing
+                                     Nochmal = Sub()
+                                                   RemoveHandler L.Label3.TextChanged, Nochmal
+                                                   L.Button1.PerformClick()
+                                               End Sub
+                                     AddHandler L.Label3.TextChanged, Nochmal
+                                     Anmelden(D, "kunde", "geheim")
+                                 End Sub)
             Dim F = Starten()
             F.CLB1.SetItemChecked(0, False)
             Klicken(F.Button2)
