@@ -109,9 +109,11 @@ Public Class Download
                     BytesRead = Reader.Read(Buffer, 0, 1024)
                     Writer.Write(Buffer, 0, BytesRead)
                     CntBytes = CntBytes + BytesRead
-                    ProgressBar1.Value = CntBytes / FileLenght * 100
-                    ProgressBar1.Refresh()
-                    Label3.Text = "Downloadverlauf: " & Math.Round(CntBytes / FileLenght * 100) & " %"
+                    If FileLenght > 0 Then 'ohne Längenangabe (-1) kein Fortschritt
+                        ProgressBar1.Value = CntBytes / FileLenght * 100
+                        ProgressBar1.Refresh()
+                        Label3.Text = "Downloadverlauf: " & Math.Round(CntBytes / FileLenght * 100) & " %"
+                    End If
                     Application.DoEvents()
                 Loop Until BytesRead = 0
             Catch ex As Exception
