@@ -67,6 +67,7 @@ Module allgemein
         For tLong = 0 To Index
             tLine = fs.ReadLine()
         Next
+        fs.Close()
 
         ' Empty entries are dropped, so runs of spaces between the R, G and B fields are fine.
         farbsatz = tLine.Split(SetParms, StringSplitOptions.RemoveEmptyEntries)
@@ -113,6 +114,7 @@ Module allgemein
             End If
             tLine = fs.ReadLine()
         Loop While Not tLine Is Nothing
+        fs.Close()
         ' Trims to exactly the number of lines read.
         ReDim Preserve ColorsArr(4, readlong - 1)
     End Sub
