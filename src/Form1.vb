@@ -92,13 +92,14 @@ Public Class Form1
 		'webdatei lesen (string puffern)
 		webtext = myLocalWebClient.DownloadString("https://www.softwarehaus.example/kundenbereich/aktversionen.txt")
 		If DEB Then MsgBox(webtext, vbInformation)
+		'Zeilenenden einheitlich CRLF, auch nach der letzten Zeile
+		webtext = Replace(Replace(webtext, vbCrLf, vbLf), vbLf, vbNewLine) & vbNewLine
 
 		'Version des Installationstools in strTmp
 		Pos = InStr(webtext, "INSTALLATIONSASSISTENT=", CompareMethod.Text)
 		Pos1 = InStr(Pos, webtext, vbNewLine)
-		' Offset 23 is the length of "INSTALLATIONSASSISTENT=". Each key must be present and
-		' followed by a CRLF line break, otherwise Pos or Pos1 is 0 and InStr or Mid$ raises an
-		' error.
+		' Offset 23 is the length of "INSTALLATIONSASSISTENT=". Each key must be present, otherwise
+		' Pos is 0 and InStr raises an error.
 		strTmp = Mid$(webtext, Pos + 23, Pos1 - Pos - 23)
 		Details(0, 0) = "INSTALLATIONSASSISTENT"
 		Details(0, 1) = DelPunkte(strTmp, 0)
