@@ -49,7 +49,6 @@ Module allgemein
 
 
     Public Function GetTerraColor(ByVal Index As Long) As System.Drawing.Color
-        Dim ColorText As String
         Dim fs As System.IO.StreamReader
         Dim regbase As String
         Dim tLine As String
