@@ -87,8 +87,7 @@ Public Class Download
         End If
 
         For i = 0 To Pos
-            Dim Item = (ListView1.Items.Item(i))
-            Item.SubItems(1) = New ListViewItem.ListViewSubItem(ListView1.Items.Item(i), "Download")
+            ListView1.Items.Item(i).SubItems(1) = New ListViewItem.ListViewSubItem(ListView1.Items.Item(i), "Download")
             ListView1.Refresh()
             Link = Liste(i, 1)
             Pfad = "C:\ZALVINIA\Install\" & RightStr(Link, Len(Link) - InStrRev(Link, "/"))
