@@ -273,7 +273,7 @@ Public Class Form1
 				ListView1.Items(5).SubItems.Add(strTmp)
 				'strTmp     TalnoRio.Exe  7.2.17.97  -  27.09.2019
 				Pos = InStr(strTmp, "-")
-				' Position 13 is the second space after "TalnoRio.Exe", and Trim drops it. The text
+				' Position 13 is the first space after "TalnoRio.Exe", and Trim drops both. The text
 				' up to the first "-" is the version, so the version itself must not contain "-".
 				strTmp = Trim(Mid$(strTmp, 13, Pos - 13))
 				' alle Leerzeichen entfernen
